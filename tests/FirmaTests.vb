@@ -90,14 +90,19 @@ Public Class FirmaTests
     End Sub
 
     ''' <summary>
-    ''' Puts the test certificate into the current user's personal store for the action, then
-    ''' takes it out again.
+    ''' Puts the test certificate with its private key into the current user's personal store, as
+    ''' the README does with certmgr, for the action; then takes it out again.
     ''' </summary>
     Private Sub ConCertificadoEnElRepositorio(accion As Action(Of X509Certificate2))
-        Dim certificado As New X509Certificate2(P12, Clave, X509KeyStorageFlags.PersistKeySet)
+        Dim certmgr As New ProcessStartInfo("certmgr", "-add -c -p " & Clave & " My """ & P12 & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True}
+        Using proceso = Process.Start(certmgr)
+            proceso.StandardOutput.ReadToEnd()
+            proceso.WaitForExit()
+        End Using
+        Dim certificado As New X509Certificate2(P12, Clave)
         Dim store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
         store.Open(OpenFlags.ReadWrite)
-        store.Add(certificado)
         Try
             accion(certificado)
         Finally
