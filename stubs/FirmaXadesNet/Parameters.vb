@@ -23,7 +23,7 @@ End Namespace
 
 Namespace Signature
     Public Class SignatureDocument
-        Friend ReadOnly Document As XmlDocument
+        Private ReadOnly Document As XmlDocument
 
         Friend Sub New(document As XmlDocument)
             Me.Document = document
