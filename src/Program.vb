@@ -19,8 +19,8 @@ Module Program
         Dim form As Boolean = False
         Try
             ' A value is read as args(i + 1) but not skipped, so the loop also matches it against
-            ' the flag names. A flag given last with no value throws, and the outer Catch only
-            ' logs it.
+            ' the flag names. A flag given last with no value throws, and the outer Catch logs it
+            ' and prints the ERROR line.
             For i = 0 To args.Length - 1
                 Select Case args(i)
                     Case "-form"
@@ -88,9 +88,10 @@ Module Program
             End If
 
         Catch ex As Exception
-            ' Exceptions are only logged here; nothing is printed to the console.
+            ' Exceptions are logged here, and the ERROR line tells the caller that nothing was signed.
             Dim l3 As New EscribirLog()
             l3.AppEscribirLog("Error:" & ex.Message, False)
+            Console.WriteLine("ERROR: El fichero no se ha firmado.")
         End Try
     End Sub
 

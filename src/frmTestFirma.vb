@@ -23,9 +23,11 @@ Public Class frmTestFirma
         Dim pelveniaSign As Firma
         pelveniaSign = New Firma
 
-        pelveniaSign.FirmaXML_Xades(nombreFichero, nombreFicheroFirmado, certificado, UsaRepositorio, contraseña)
-
-        MsgBox("Finalizado")
+        If pelveniaSign.FirmaXML_Xades(nombreFichero, nombreFicheroFirmado, certificado, UsaRepositorio, contraseña) Then
+            MsgBox("Finalizado")
+        Else
+            MsgBox("ERROR: El fichero no se ha firmado.")
+        End If
 
     End Sub
 
@@ -33,14 +35,14 @@ Public Class frmTestFirma
         Try
 
             Dim sFile As String
-            Dim OFD As New Windows.Forms.OpenFileDialog
+            Dim OFD As New Windows.Forms.SaveFileDialog
             OFD.InitialDirectory = ""
             OFD.Filter = "XML (*.xml)|*.xml"
             OFD.FilterIndex = 2
             ' Puts the process current directory back after the dialog closes, so relative paths
             ' used later are not shifted.
             OFD.RestoreDirectory = True
-            OFD.ShowDialog()
+            If OFD.ShowDialog() <> DialogResult.OK Then Return
             sFile = OFD.FileName
             txtNombreFicheroFirmado.Text = sFile
 
@@ -58,7 +60,7 @@ Public Class frmTestFirma
             OFD.Filter = "XML (*.xml)|*.xml"
             OFD.FilterIndex = 2
             OFD.RestoreDirectory = True
-            OFD.ShowDialog()
+            If OFD.ShowDialog() <> DialogResult.OK Then Return
             sFile = OFD.FileName
             txtNombreFichero.Text = sFile
 
@@ -109,11 +111,12 @@ Public Class frmTestFirma
         Dim pelveniaSign As Firma
         pelveniaSign = New Firma
 
-        pelveniaSign.FirmaXML_Xades(nombreFichero, nombreFicheroFirmado, certificado, UsaRepositorio, contraseña)
-
-        ' Reached only if FirmaXML_Xades returns; this handler has no Try, so a signing error is
-        ' not caught here.
-        MsgBox("Finalizado")
+        ' FirmaXML_Xades logs a signing error and returns False; this handler has no Try.
+        If pelveniaSign.FirmaXML_Xades(nombreFichero, nombreFicheroFirmado, certificado, UsaRepositorio, contraseña) Then
+            MsgBox("Finalizado")
+        Else
+            MsgBox("ERROR: El fichero no se ha firmado.")
+        End If
 
 
     End Sub

@@ -70,8 +70,8 @@ Public Class FirmaTests
     End Sub
 
     <Fact>
-    Public Sub ExcepcionEnMainSoloSeAnotaEnElLog()
-        Assert.Equal("", Ejecutar("-i"))
+    Public Sub ExcepcionEnMainSeAnotaEnElLogYDaError()
+        Assert.Equal("ERROR: El fichero no se ha firmado." & Environment.NewLine, Ejecutar("-i"))
         Assert.StartsWith("Error:", File.ReadAllText(EscribirLog.Fichero).Substring(20))
     End Sub
 
