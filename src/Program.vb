@@ -64,21 +64,21 @@ Module Program
                 End If
 
 
-                Dim l3 As New EscribirLog()
-                l3.AppEscribirLog("Iniciando firma.", False)
-                l3.AppEscribirLog("...Fichero Firma: " & fichero_firma, False)
-                l3.AppEscribirLog("...Fichero Firmado: " & fichero_firmado, False)
+                Dim log As New EscribirLog()
+                log.AppEscribirLog("Iniciando firma.", False)
+                log.AppEscribirLog("...Fichero Firma: " & fichero_firma, False)
+                log.AppEscribirLog("...Fichero Firmado: " & fichero_firmado, False)
 
                 Dim Firma As Firma = New Firma()
                 If Firma.FirmaXML_Xades(fichero_firma, fichero_firmado, certificado, parameterAfirmado, password) = True Then
-                    l3.AppEscribirLog("...OK: Fichero firmado correctamente.", False)
+                    log.AppEscribirLog("...OK: Fichero firmado correctamente.", False)
                     Console.WriteLine("OK: Fichero firmado correctamente.")
                 Else
-                    l3.AppEscribirLog("...ERROR: El fichero no se ha firmado.", False)
+                    log.AppEscribirLog("...ERROR: El fichero no se ha firmado.", False)
                     Console.WriteLine("ERROR: El fichero no se ha firmado.")
 
                 End If
-                l3.AppEscribirLog("Finalizando firma.", False)
+                log.AppEscribirLog("Finalizando firma.", False)
                 If debug = True Then
                     ' Waits for a key so the debug output stays visible.
                     Console.ReadKey()
@@ -89,8 +89,8 @@ Module Program
 
         Catch ex As Exception
             ' Exceptions are logged here, and the ERROR line tells the caller that nothing was signed.
-            Dim l3 As New EscribirLog()
-            l3.AppEscribirLog("Error:" & ex.Message, False)
+            Dim log As New EscribirLog()
+            log.AppEscribirLog("Error:" & ex.Message, False)
             Console.WriteLine("ERROR: El fichero no se ha firmado.")
         End Try
     End Sub
