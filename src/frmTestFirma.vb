@@ -34,7 +34,6 @@ Public Class frmTestFirma
     Private Sub btnFicheroXMLSalida_Click(sender As Object, e As EventArgs) Handles btnFicheroXMLSalida.Click
         Try
 
-            Dim sFile As String
             Dim OFD As New Windows.Forms.SaveFileDialog
             OFD.InitialDirectory = ""
             OFD.Filter = "XML (*.xml)|*.xml"
@@ -43,8 +42,7 @@ Public Class frmTestFirma
             ' used later are not shifted.
             OFD.RestoreDirectory = True
             If OFD.ShowDialog() <> DialogResult.OK Then Return
-            sFile = OFD.FileName
-            txtNombreFicheroFirmado.Text = sFile
+            txtNombreFicheroFirmado.Text = OFD.FileName
 
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -54,15 +52,13 @@ Public Class frmTestFirma
     Private Sub btnFicheroXMLEntrada_Click(sender As Object, e As EventArgs) Handles btnFicheroXMLEntrada.Click
         Try
 
-            Dim sFile As String
             Dim OFD As New Windows.Forms.OpenFileDialog
             OFD.InitialDirectory = ""
             OFD.Filter = "XML (*.xml)|*.xml"
             OFD.FilterIndex = 2
             OFD.RestoreDirectory = True
             If OFD.ShowDialog() <> DialogResult.OK Then Return
-            sFile = OFD.FileName
-            txtNombreFichero.Text = sFile
+            txtNombreFichero.Text = OFD.FileName
 
         Catch ex As Exception
             MsgBox(ex.Message)
