@@ -34,15 +34,15 @@ Public Class frmTestFirma
     Private Sub btnFicheroXMLSalida_Click(sender As Object, e As EventArgs) Handles btnFicheroXMLSalida.Click
         Try
 
-            Dim OFD As New Windows.Forms.SaveFileDialog
-            OFD.InitialDirectory = ""
-            OFD.Filter = "XML (*.xml)|*.xml"
-            OFD.FilterIndex = 2
+            Dim SFD As New Windows.Forms.SaveFileDialog
+            SFD.InitialDirectory = ""
+            SFD.Filter = "XML (*.xml)|*.xml"
+            SFD.FilterIndex = 2
             ' Puts the process current directory back after the dialog closes, so relative paths
             ' used later are not shifted.
-            OFD.RestoreDirectory = True
-            If OFD.ShowDialog() <> DialogResult.OK Then Return
-            txtNombreFicheroFirmado.Text = OFD.FileName
+            SFD.RestoreDirectory = True
+            If SFD.ShowDialog() <> DialogResult.OK Then Return
+            txtNombreFicheroFirmado.Text = SFD.FileName
 
         Catch ex As Exception
             MsgBox(ex.Message)
